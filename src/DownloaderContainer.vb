@@ -1,0 +1,400 @@
+Imports System.Net
+
+''' <summary>
+''' Runs one tile job for a pair of forms. Every entry point blocks its thread, sleeping one second
+''' per pause step, and sends each screen update through Invoke, so running it on the UI thread
+''' would freeze the window during pauses.
+''' </summary>
+Class DownloaderContainer
+    Public ParentForm As DownloadingForm
+    Private FrontForm As Form1
+    Public MinX As Integer
+    Public MinY As Integer
+    Public MaxX As Integer
+    Public MaxY As Integer
+    Public Zoom As Integer
+    Public MinLon As Double
+    Public MaxLon As Double
+    Public MinLat As Double
+    Public MaxLat As Double
+    Public MaxExtent As Double
+    Public TileServer As String
+    Public LocalDirectory As String
+    Public Pause As Integer
+    Public Every As Integer
+    Public ZoomLevels As List(Of Integer)
+    Private TilesUpdated As Integer
+    Private TilesSkipped As Integer
+    Private EveryCounter As Integer
+    ''' <summary>
+    ''' The first form becomes ParentForm and the second FrontForm. Each is converted implicitly to
+    ''' its declared type, so passing another kind of Form throws InvalidCastException.
+    ''' </summary>
+    Public Sub New(TheForm As Form, TheParentForm As Form)
+        ParentForm = TheForm
+        FrontForm = TheParentForm
+        ZoomLevels = New List(Of Integer)
+    End Sub
+    Public Sub Download()
+        TilesUpdated = 0
+        TilesSkipped = 0
+        ' Pacing example with Every = 3: downloads 1 to 3 count the counter down to 0, the 4th
+        ' pauses and resets it to 2, and the 7th pauses next. Every = 0 pauses after each
+        ' download. A negative Every never reaches 0, so it never pauses.
+        EveryCounter = Every
+        DownloadGeneric()
+        Dim Success As String
+        Dim Failure As String
+        If TilesUpdated = 1 Then
+            Success = ""
+        Else
+            Success = "s"
+        End If
+        If TilesSkipped = 1 Then
+            Failure = ""
+        Else
+            Failure = "s"
+        End If
+        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Download complete. " & TilesUpdated & " tile" & Success & " updated, " & TilesSkipped & " tile" & Failure & " skipped." & vbCrLf})
+        ParentForm.Invoke(ParentForm.CallDownloadingCompleteDelegate)
+    End Sub
+    ''' <summary>
+    ''' Fetches every tile of the current Zoom from MinX..MaxX and MinY..MaxY, both inclusive, into
+    ''' LocalDirectory/Zoom/x/y.png. RangeFound set to True means the tile is skipped.
+    ''' </summary>
+    Private Sub DownloadGeneric()
+        Dim Response As HttpWebRequest
+        Dim Request As HttpWebResponse
+        Dim Encoder As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
+        Dim FirstIndex As Integer
+        Dim CharBuffer(256) As Char
+        Dim MyReader As System.IO.StreamReader
+        Dim MyStream As System.IO.Stream
+        Dim RangeFound As Boolean
+        Dim LastWriteTime As DateTime
+        Dim LastRenderedTimeSubstring As String
+        Dim LastRenderedTimeString As String
+        Dim LastRendered As DateTime
+        RangeFound = False
+        If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "/" & Zoom) = False Then
+            My.Computer.FileSystem.CreateDirectory(LocalDirectory & "/" & Zoom)
+        End If
+        For x = MinX To MaxX
+            If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "/" & Zoom & "/" & x) = False Then
+                My.Computer.FileSystem.CreateDirectory(LocalDirectory & "/" & Zoom & "/" & x)
+            End If
+            For y = MinY To MaxY
+                ' The render status is asked only below zoom 16 and only when a local copy exists.
+                ' In every other case the tile is downloaded without a check.
+                If (Zoom < 16) And (My.Computer.FileSystem.FileExists(LocalDirectory & "/" & Zoom & "/" & x & "/" & y & ".png") = True) Then
+                    Response = HttpWebRequest.Create(TileServer & Zoom & "/" & x & "/" & y & ".png/status")
+                    ' Any failure in the status check is swallowed and the tile is then
+                    ' downloaded. This covers a network error, a short page, or a page without the
+                    ' marker.
+                    Try
+                        Request = Response.GetResponse()
+                        If Request.StatusCode = HttpStatusCode.OK Then
+                            MyStream = Request.GetResponseStream()
+                            MyReader = New System.IO.StreamReader(MyStream, Encoder)
+                            ' One Read call is made, and only what it returns is searched. That is
+                            ' at most 255 characters.
+                            FirstIndex = MyReader.Read(CharBuffer, 0, 255)
+                            MyReader.Close()
+                            Request.Close()
+                            LastRenderedTimeSubstring = New String(CharBuffer, 0, FirstIndex)
+                            ' Skips the 16-character marker and 5 more characters.
+                            LastRenderedTimeSubstring = LastRenderedTimeSubstring.Remove(0, LastRenderedTimeSubstring.LastIndexOf("Last rendered at") + 21)
+                            ' Keeps 20 characters and moves characters 7 to 14 to the end after a
+                            ' space. For example, abcdefgHHHHHHHHtuvwx becomes abcdefgtuvwx
+                            ' HHHHHHHH.
+                            LastRenderedTimeSubstring = LastRenderedTimeSubstring.Substring(0, 20)
+                            LastRenderedTimeString = LastRenderedTimeSubstring.Substring(7, 8)
+                            LastRenderedTimeSubstring = LastRenderedTimeSubstring.Remove(7, 8)
+                            LastRenderedTimeSubstring = LastRenderedTimeSubstring & " " & LastRenderedTimeString
+                            Dim result As DateTime
+                            ' Parsing uses the current culture. If parsing fails, the tile is
+                            ' downloaded.
+                            If DateTime.TryParse(LastRenderedTimeSubstring, result) Then
+                                LastRendered = result
+                                LastWriteTime = New System.IO.FileInfo(LocalDirectory & "/" & Zoom & "/" & x & "/" & y & ".png").LastWriteTimeUtc
+                                ' DateTime comparison uses ticks only, so the parsed time is
+                                ' treated as UTC. A render time equal to the file time still
+                                ' downloads.
+                                If LastRendered < LastWriteTime Then
+                                    TilesSkipped += 1
+                                    RangeFound = True
+                                End If
+                            End If
+                        End If
+                    Catch ex As Exception
+                    End Try
+                End If
+                If RangeFound = False Then
+                    Try
+                        ' Arguments are no credentials, no dialog, a 2000 ms connection timeout,
+                        ' and overwrite of the existing file.
+                        My.Computer.Network.DownloadFile(TileServer & Zoom & "/" & x & "/" & y & ".png", LocalDirectory & "/" & Zoom & "/" & x & "/" & y & ".png", "", "", False, 2000, True)
+                        ParentForm.Invoke(ParentForm.PictureBox1LoadDelegate, {LocalDirectory & "/" & Zoom & "/" & x & "/" & y & ".png"})
+                        TilesUpdated += 1
+                        If EveryCounter = 0 Then
+                            For i = Pause To 1 Step -1
+                                ParentForm.Invoke(ParentForm.PauseLabelUpdateDelegate, {i})
+                                System.Threading.Thread.Sleep(1000)
+                            Next
+                            ParentForm.Invoke(ParentForm.PauseLabelUpdateDelegate, {0})
+                            If Every > 0 Then
+                                EveryCounter = Every - 1
+                            End If
+                        Else
+                            EveryCounter = EveryCounter - 1
+                        End If
+                    Catch ex As Exception
+                        ' The URL is added to the error list, which DownloadErrors reads back
+                        ' later to retry.
+                        FrontForm.Invoke(FrontForm.ErrorListViewUpdater, {TileServer & Zoom & "/" & x & "/" & y & ".png", ex.Message})
+                        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {TileServer & Zoom & "/" & x & "/" & y & ".png:  " & ex.Message & vbCrLf})
+                    End Try
+                End If
+                ' Exactly one progress step is taken per tile, whatever the outcome. The progress
+                ' bar maximum must therefore equal the tile count.
+                ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
+                RangeFound = False
+            Next
+        Next
+    End Sub
+    ''' <summary>
+    ''' Rechecks every file already stored under zoom folders 1 to 18. EveryCounter is not reset
+    ''' here, so pacing carries on from the previous run's count.
+    ''' </summary>
+    Public Sub Update()
+        Dim Response As HttpWebRequest
+        Dim Request As HttpWebResponse
+        Dim Encoder As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
+        Dim TileZoom As String
+        Dim FirstIndex As Integer
+        Dim CharBuffer(256) As Char
+        Dim MyReader As System.IO.StreamReader
+        Dim MyStream As System.IO.Stream
+        Dim RangeFound As Boolean
+        Dim LastWriteTime As DateTime
+        Dim LastRenderedTimeSubstring As String
+        Dim LastRenderedTimeString As String
+        Dim LastRenderedTimeHoldingVariable As String
+        Dim LastRendered As DateTime
+        Dim Success As String
+        Dim Failure As String
+        RangeFound = False
+        TilesUpdated = 0
+        TilesSkipped = 0
+        For i = 1 To 18
+            TileZoom = i.ToString
+            If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "/" & TileZoom) Then
+                Dim Zoomer As New System.IO.DirectoryInfo(LocalDirectory & "/" & TileZoom)
+                For Each d In Zoomer.GetDirectories
+                    Dim Stretcher As New System.IO.DirectoryInfo(d.FullName)
+                    For Each f In Stretcher.GetFiles
+                        ' Thumbs.db is skipped but still takes a progress step. Every other file
+                        ' is checked whatever its extension.
+                        If f.Name <> "Thumbs.db" Then
+                            Response = HttpWebRequest.Create(TileServer & TileZoom & "/" & d.Name & "/" & f.Name & "/status")
+                            ' The download sits in the same Try as the status check. A failed
+                            ' status request therefore skips the download.
+                            Try
+                                Request = Response.GetResponse()
+                                If Request.StatusCode = HttpStatusCode.OK Then
+                                    MyStream = Request.GetResponseStream()
+                                    MyReader = New System.IO.StreamReader(MyStream, Encoder)
+                                    FirstIndex = MyReader.Read(CharBuffer, 0, 255)
+                                    MyReader.Close()
+                                    Request.Close()
+                                    LastRenderedTimeHoldingVariable = New String(CharBuffer, 0, FirstIndex)
+                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable.Remove(0, LastRenderedTimeHoldingVariable.LastIndexOf("Last rendered at") + 21)
+                                    LastRenderedTimeString = LastRenderedTimeHoldingVariable.Substring(7, 8)
+                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable.Remove(7, 8)
+                                    ' Unlike DownloadGeneric, no space is inserted here and the
+                                    ' text is not cut to 20 characters.
+                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable & LastRenderedTimeString
+                                    Dim result As DateTime
+                                    If DateTime.TryParse(LastRenderedTimeHoldingVariable, result) Then
+                                        LastRendered = result
+                                        LastWriteTime = f.LastWriteTimeUtc
+                                        If LastRendered < LastWriteTime Then
+                                            TilesSkipped += 1
+                                            RangeFound = True
+                                        End If
+                                    End If
+                                End If
+                                If RangeFound = False Then
+                                    My.Computer.Network.DownloadFile(TileServer & TileZoom & "/" & d.Name & "/" & f.Name, LocalDirectory & "/" & TileZoom & "/" & d.Name & "/" & f.Name, "", "", False, 2000, True)
+                                    ParentForm.Invoke(ParentForm.PictureBox1LoadDelegate, {LocalDirectory & "/" & TileZoom & "/" & d.Name & "/" & f.Name})
+                                    TilesUpdated += 1
+                                    If EveryCounter = 0 Then
+                                        For ii = Pause To 1 Step -1
+                                            ParentForm.Invoke(ParentForm.PauseLabelUpdateDelegate, {ii})
+                                            System.Threading.Thread.Sleep(1000)
+                                        Next
+                                        ParentForm.Invoke(ParentForm.PauseLabelUpdateDelegate, {0})
+                                        If Every > 0 Then
+                                            EveryCounter = Every - 1
+                                        End If
+                                    Else
+                                        EveryCounter = EveryCounter - 1
+                                    End If
+                                End If
+                            Catch ex As Exception
+                                ' This failure goes only to the text box, not the error list, so
+                                ' DownloadErrors will not retry it.
+                                FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {TileServer & TileZoom & "/" & d.Name & "/" & f.Name & ":  " & ex.Message & vbCrLf})
+                            End Try
+                        End If
+                        ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
+                        RangeFound = False
+                    Next
+                Next
+            End If
+        Next
+        If TilesUpdated = 1 Then
+            Success = ""
+        Else
+            Success = "s"
+        End If
+        If TilesSkipped = 1 Then
+            Failure = ""
+        Else
+            Failure = "s"
+        End If
+        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Update complete. " & TilesUpdated & " tile" & Success & " updated, " & TilesSkipped & " tile" & Failure & " skipped." & vbCrLf})
+        ParentForm.Invoke(ParentForm.CallDownloadingCompleteDelegate)
+    End Sub
+    ''' <summary>
+    ''' Downloads the same area at each zoom in ZoomLevels. The counters and pacing run on across
+    ''' levels.
+    ''' </summary>
+    Public Sub DownloadSlippy()
+        Dim TenThePowerOfZoom As Integer
+        Dim SubtendedCurrentZoom As Integer
+        TilesUpdated = 0
+        TilesSkipped = 0
+        EveryCounter = Every
+        For Each SubtendedCurrentZoom In ZoomLevels
+            Zoom = SubtendedCurrentZoom
+            TenThePowerOfZoom = 2 ^ Zoom
+            ' Both axes map linearly, so the bounds must be in the units of MaxExtent, with
+            ' -MaxExtent..+MaxExtent spanning the grid. Example at zoom 2 with MinLon =
+            ' -MaxExtent/2 and MaxLon = 0: MinX = floor(0.25*4) = 1 and MaxX = floor(0.5*4) + 1 =
+            ' 3. Nothing clamps the result, so MaxLon = +MaxExtent gives MaxX = 2^z + 1.
+            MaxX = Math.Floor((MaxLon + MaxExtent) / (2 * MaxExtent) * TenThePowerOfZoom) + 1
+            MinX = Math.Floor((MinLon + MaxExtent) / (2 * MaxExtent) * TenThePowerOfZoom)
+            ' Rows count down from the top edge. MaxLat therefore gives MinY, and MinLat gives
+            ' MaxY plus one.
+            MinY = Math.Floor((1 - ((MaxLat + MaxExtent) / (2 * MaxExtent))) * TenThePowerOfZoom)
+            MaxY = Math.Floor((1 - ((MinLat + MaxExtent) / (2 * MaxExtent))) * TenThePowerOfZoom) + 1
+            DownloadGeneric()
+        Next
+        Dim Success As String
+        Dim Failure As String
+        If TilesUpdated = 1 Then
+            Success = ""
+        Else
+            Success = "s"
+        End If
+        If TilesSkipped = 1 Then
+            Failure = ""
+        Else
+            Failure = "s"
+        End If
+        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Download complete. " & TilesUpdated & " tile" & Success & " updated, " & TilesSkipped & " tile" & Failure & " skipped." & vbCrLf})
+        ParentForm.Invoke(ParentForm.CallDownloadingCompleteDelegate)
+    End Sub
+    ''' <summary>
+    ''' Retries the URLs in the error list one at a time until the exchanger returns an empty
+    ''' string.
+    ''' </summary>
+    Public Sub DownloadErrors()
+        Dim InstanceTileServer As TileServerClass = Nothing
+        Dim TileAttributesRaw As String
+        Dim YCoo, ZCoo As Integer
+        TilesUpdated = 0
+        ' "First" fetches the first entry. Passing "Failed" or "Success" with a URL records that
+        ' outcome and returns the next entry.
+        TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"First", ""})
+        While TileAttributesRaw <> ""
+            ' Assumes a 4-character extension. For example, h/t/3/5/7.png gives ZCoo 7 (the file
+            ' name), YCoo 5 (the folder), Zoom 3 and TileServer h/t/. A non-numeric segment makes
+            ' CInt throw outside any Try, which ends the method.
+            TileAttributesRaw = TileAttributesRaw.Remove(TileAttributesRaw.Count - 4, 4)
+            ZCoo = CInt(TileAttributesRaw.Substring(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1))
+            TileAttributesRaw = TileAttributesRaw.Remove(TileAttributesRaw.LastIndexOf("/"), TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/"))
+            YCoo = CInt(TileAttributesRaw.Substring(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1))
+            TileAttributesRaw = TileAttributesRaw.Remove(TileAttributesRaw.LastIndexOf("/"), TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/"))
+            Zoom = CInt(TileAttributesRaw.Substring(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1))
+            TileAttributesRaw = TileAttributesRaw.Remove(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1)
+            TileServer = TileAttributesRaw
+            ' The server settings are looked up only when the server differs from the previous
+            ' entry.
+            If InstanceTileServer Is Nothing OrElse InstanceTileServer.Address <> TileServer Then
+                InstanceTileServer = FrontForm.Invoke(FrontForm.TileServerInstanceReturner, {TileServer})
+                If Not InstanceTileServer Is Nothing Then
+                    Every = InstanceTileServer.Every
+                    Pause = InstanceTileServer.Pause
+                    LocalDirectory = ParentForm.LocalDirectory & "\" & InstanceTileServer.Name
+                Else
+                    ' With Pause at 0 the countdown loop never runs. LocalDirectory keeps its
+                    ' previous value.
+                    Pause = 0
+                    Every = 0
+                End If
+                ' Pacing restarts whenever the server changes.
+                EveryCounter = Every
+            End If
+            Try
+                If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "\" & Zoom) = False Then
+                    My.Computer.FileSystem.CreateDirectory(LocalDirectory & "\" & Zoom)
+                End If
+                If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "\" & Zoom & "\" & YCoo) = False Then
+                    My.Computer.FileSystem.CreateDirectory(LocalDirectory & "\" & Zoom & "\" & YCoo)
+                End If
+            Catch ex As Exception
+                ' Continue While skips the shared lines at the end of the loop, so each catch
+                ' takes its own progress step and fetches the next entry.
+                FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {TileServer & Zoom & "\" & YCoo & "\" & ZCoo & ":  " & ex.Message & vbCrLf})
+                ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
+                TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Failed", TileAttributesRaw})
+                Continue While
+            End Try
+            Try
+                My.Computer.Network.DownloadFile(TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png", LocalDirectory & "\" & Zoom & "\" & YCoo & "\" & ZCoo & ".png", "", "", False, 2000, True)
+                ParentForm.Invoke(ParentForm.PictureBox1LoadDelegate, {LocalDirectory & "\" & Zoom & "\" & YCoo & "\" & ZCoo & ".png"})
+                TilesUpdated += 1
+                If EveryCounter = 0 Then
+                    For i = Pause To 1 Step -1
+                        ParentForm.Invoke(ParentForm.PauseLabelUpdateDelegate, {i})
+                        System.Threading.Thread.Sleep(1000)
+                    Next
+                    ParentForm.Invoke(ParentForm.PauseLabelUpdateDelegate, {0})
+                    If Every > 0 Then
+                        EveryCounter = Every - 1
+                    End If
+                Else
+                    EveryCounter = EveryCounter - 1
+                End If
+            Catch ex As Exception
+                FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png:  " & ex.Message & vbCrLf})
+                ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
+                TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Failed", TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png"})
+                Continue While
+            End Try
+            ' Each entry gets exactly one progress step and one exchange, on every path.
+            ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
+            TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Success", TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png"})
+        End While
+        Dim Success As String
+        If TilesUpdated = 1 Then
+            Success = ""
+        Else
+            Success = "s"
+        End If
+        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Download complete. " & TilesUpdated & " tile" & Success & " updated." & vbCrLf})
+        ParentForm.Invoke(ParentForm.CallDownloadingCompleteDelegate)
+    End Sub
+End Class
