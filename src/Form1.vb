@@ -202,6 +202,66 @@ Public Class Form1
         LatestVersionLabel.Text = "Checking.."
     End Sub
 
+    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+        'The settings folder holds TileServers.xml and ErrorsList.txt; it must end with a separator
+        SettingsDir = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & "/TileDownloader/"
+        If My.Computer.FileSystem.DirectoryExists(SettingsDir) = False Then
+            My.Computer.FileSystem.CreateDirectory(SettingsDir)
+        End If
+        'Load the list of tile servers saved by SaveB_Click, or start with the default server:
+        If My.Computer.FileSystem.FileExists(SettingsDir & "TileServers.xml") Then
+            Dim TileReader As New FileStream(SettingsDir & "TileServers.xml", FileMode.Open)
+            Dim ThisXMLSerializer As New XmlSerializer(TileServerList.GetType)
+            TileServerList = ThisXMLSerializer.Deserialize(TileReader)
+            TileReader.Close()
+        Else
+            Dim DefaultServer As New TileServerClass
+            With DefaultServer
+                .Name = "OpenStreetMap"
+                .Address = "http://tile.openstreetmap.org/"
+                .Pause = 1
+                .Every = 0
+            End With
+            TileServerList.Add(DefaultServer)
+        End If
+        For Each TheServer As TileServerClass In TileServerList
+            Dim NewListViewItem As New ListViewItem(TheServer.Name)
+            With NewListViewItem
+                .SubItems.Add(TheServer.Address)
+                .SubItems.Add(TheServer.Pause)
+                .SubItems.Add(TheServer.Every)
+            End With
+            ServersLV.Items.Add(NewListViewItem)
+            ServerCB.Items.Add(TheServer.Name)
+        Next
+        If ServerCB.Items.Contains(My.Settings.Server) Then
+            ServerCB.SelectedItem = My.Settings.Server
+        Else
+            ServerCB.SelectedIndex = 0
+        End If
+        'An empty setting means a first start, when updates are checked for:
+        CheckUpdateCB.Checked = (My.Settings.CheckForUpdates <> "False")
+        Windows7 = TaskbarManager.IsPlatformSupported
+
+        'Compose the map page around the selected server, centred where the map was left:
+        Dim CenterLon As String = My.Settings.MapCenterLon
+        Dim CenterLat As String = My.Settings.MapCenterLat
+        Dim CenterZoom As String = My.Settings.MapZoom
+        If CenterLon = "" Then CenterLon = "0"
+        If CenterLat = "" Then CenterLat = "0"
+        If CenterZoom = "" Then CenterZoom = "2"
+        MapBrowser.ObjectForScripting = Me
+        MapBrowser.DocumentText = SlippyMapJavascript1 & TileServerList.Find(Function(Server) Server.Name = ServerCB.SelectedItem.ToString).Address & "${z}/${x}/${y}.png" & SlippyMapJavascript2 & CenterLon & "," & CenterLat & ")," & CenterZoom & SlippyMapJavascript3
+        AddHandler ServerCB.SelectedIndexChanged, AddressOf ServerCB_SelectedIndexChanged
+
+        If CheckUpdateCB.Checked Then
+            CheckNowButton_Click(Nothing, Nothing)
+        Else
+            LatestVersionLabel.Text = "Not checked"
+            CheckNowButton.Enabled = True
+        End If
+    End Sub
+
 #End Region
 
 
