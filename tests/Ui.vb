@@ -1,0 +1,120 @@
+Imports System.Runtime.ExceptionServices
+Imports System.Xml.Serialization
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs each test's form work on a thread of its own, pumping its messages, with the user's folders
+''' moved to a fresh temporary folder before the first form is made.
+''' </summary>
+Friend Module Ui
+    Friend ReadOnly Home As String = MakeHome()
+    Friend ReadOnly SettingsDir As String = Home & "/config/TileDownloader/"
+
+    Private Function MakeHome() As String
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "TileDownloaderTests" & Guid.NewGuid.ToString("N"))
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Folder & "/config")
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Folder & "/data")
+        Return Folder
+    End Function
+
+    Friend ReadOnly Property Settings As TileDownloader.My.MySettings
+        Get
+            Return TileDownloader.My.MySettings.Default
+        End Get
+    End Property
+
+    ''' <summary>Runs Body on a new STA thread, closes what it left open and rethrows what it threw.</summary>
+    Sub Run(Body As Action)
+        Dim Failure As Exception = Nothing
+        Dim Worker As New Threading.Thread(
+            Sub()
+                Try
+                    Body()
+                Catch ex As Exception
+                    Failure = ex
+                End Try
+                For Each Leftover As Form In Application.OpenForms.Cast(Of Form).ToList
+                    Leftover.Dispose()
+                Next
+            End Sub)
+        Worker.SetApartmentState(Threading.ApartmentState.STA)
+        Worker.Start()
+        If Not Worker.Join(180000) Then Throw New TimeoutException("The test's thread did not end")
+        If Failure IsNot Nothing Then ExceptionDispatchInfo.Capture(Failure).Throw()
+    End Sub
+
+    Sub Pump(Done As Func(Of Boolean), Optional Seconds As Integer = 30)
+        Dim Deadline As Date = Now.AddSeconds(Seconds)
+        While Not Done()
+            If Now > Deadline Then Throw New TimeoutException("Waited " & Seconds & " s")
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
+    Function Server(Name As String, Address As String, Optional Pause As Integer = 0, Optional Every As Integer = 0) As TileServerClass
+        Return New TileServerClass With {.Name = Name, .Address = Address, .Pause = Pause, .Every = Every}
+    End Function
+
+    ''' <summary>Empties the settings folder and My.Settings, then writes TileServers.xml when servers are given.</summary>
+    Sub Reset(ParamArray Servers As TileServerClass())
+        If Directory.Exists(SettingsDir) Then Directory.Delete(SettingsDir, True)
+        Directory.CreateDirectory(SettingsDir)
+        With Settings
+            .Directory = ""
+            .Server = ""
+            .MapCenterLon = ""
+            .MapCenterLat = ""
+            .MapZoom = ""
+            .CheckForUpdates = "False"
+        End With
+        If Servers.Length > 0 Then
+            Using Stream As New FileStream(SettingsDir & "TileServers.xml", FileMode.Create)
+                Call New XmlSerializer(GetType(List(Of TileServerClass))).Serialize(Stream, Servers.ToList)
+            End Using
+        End If
+    End Sub
+
+    ''' <summary>Shows a new Form1 as the program does, and waits for its Shown handler.</summary>
+    Function StartForm1() As Form1
+        Dim Main As New Form1
+        Main.Show()
+        Pump(Function() Main.ServerCB.SelectedIndex >= 0)
+        Return Main
+    End Function
+
+    Function ItemTexts(List As ListView) As String()
+        Return List.Items.Cast(Of ListViewItem).Select(Function(Item) Item.Text).ToArray
+    End Function
+
+    ''' <summary>
+    ''' Answers the next modal dialog that has a button with this text: Fill runs on the dialog, then
+    ''' the button is clicked.
+    ''' </summary>
+    Sub Answer(ButtonText As String, Optional Fill As Action(Of Form) = Nothing)
+        Dim Poll As New Timer With {.Interval = 50}
+        AddHandler Poll.Tick,
+            Sub()
+                For Each Dialog As Form In Application.OpenForms
+                    Dim Found As Button = FindButton(Dialog, ButtonText)
+                    If Dialog.Modal AndAlso Dialog.Visible AndAlso Found IsNot Nothing Then
+                        Poll.Dispose()
+                        If Fill IsNot Nothing Then Fill(Dialog)
+                        Found.PerformClick()
+                        Exit Sub
+                    End If
+                Next
+            End Sub
+        Poll.Start()
+    End Sub
+
+    Private Function FindButton(Parent As Control, ButtonText As String) As Button
+        For Each Child As Control In Parent.Controls
+            If TypeOf Child Is Button AndAlso Child.Text.Replace("&", "") = ButtonText Then Return Child
+            Dim Inner As Button = FindButton(Child, ButtonText)
+            If Inner IsNot Nothing Then Return Inner
+        Next
+        Return Nothing
+    End Function
+End Module
