@@ -163,8 +163,7 @@ Class DownloaderContainer
         Next
     End Sub
     ''' <summary>
-    ''' Rechecks every file already stored under zoom folders 1 to 18. EveryCounter is not reset
-    ''' here, so pacing carries on from the previous run's count.
+    ''' Rechecks every file already stored under zoom folders 1 to 18.
     ''' </summary>
     Public Sub Update()
         Dim Response As HttpWebRequest
@@ -186,6 +185,7 @@ Class DownloaderContainer
         RangeFound = False
         TilesUpdated = 0
         TilesSkipped = 0
+        EveryCounter = Every
         For i = 1 To 18
             TileZoom = i.ToString
             If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "/" & TileZoom) Then
@@ -209,11 +209,12 @@ Class DownloaderContainer
                                     Request.Close()
                                     LastRenderedTimeHoldingVariable = New String(CharBuffer, 0, FirstIndex)
                                     LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable.Remove(0, LastRenderedTimeHoldingVariable.LastIndexOf("Last rendered at") + 21)
+                                    ' Parsed as in DownloadGeneric: cut to 20 characters, the time
+                                    ' moved to the end after a space.
+                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable.Substring(0, 20)
                                     LastRenderedTimeString = LastRenderedTimeHoldingVariable.Substring(7, 8)
                                     LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable.Remove(7, 8)
-                                    ' Unlike DownloadGeneric, no space is inserted here and the
-                                    ' text is not cut to 20 characters.
-                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable & LastRenderedTimeString
+                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable & " " & LastRenderedTimeString
                                     Dim result As DateTime
                                     If DateTime.TryParse(LastRenderedTimeHoldingVariable, result) Then
                                         LastRendered = result
@@ -337,7 +338,7 @@ Class DownloaderContainer
                 If Not InstanceTileServer Is Nothing Then
                     Every = InstanceTileServer.Every
                     Pause = InstanceTileServer.Pause
-                    LocalDirectory = ParentForm.LocalDirectory & "\" & InstanceTileServer.Name
+                    LocalDirectory = ParentForm.LocalDirectory & "/" & InstanceTileServer.Name
                 Else
                     ' With Pause at 0 the countdown loop never runs. LocalDirectory keeps its
                     ' previous value.
@@ -359,12 +360,12 @@ Class DownloaderContainer
                 ' takes its own progress step and fetches the next entry.
                 FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {TileServer & Zoom & "\" & YCoo & "\" & ZCoo & ":  " & ex.Message & vbCrLf})
                 ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
-                TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Failed", TileAttributesRaw})
+                TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Failed", TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png"})
                 Continue While
             End Try
             Try
                 My.Computer.Network.DownloadFile(TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png", LocalDirectory & "\" & Zoom & "\" & YCoo & "\" & ZCoo & ".png", "", "", False, 2000, True)
-                ParentForm.Invoke(ParentForm.PictureBox1LoadDelegate, {LocalDirectory & "\" & Zoom & "\" & YCoo & "\" & ZCoo & ".png"})
+                ParentForm.Invoke(ParentForm.PictureBox1LoadDelegate, {LocalDirectory & "/" & Zoom & "/" & YCoo & "/" & ZCoo & ".png"})
                 TilesUpdated += 1
                 If EveryCounter = 0 Then
                     For i = Pause To 1 Step -1

@@ -350,8 +350,9 @@ Public Class Form1
 
         'First count up the number of tiles on the hard disk already:
         FeedbackTB.AppendText("Counting tiles.." & vbCrLf)
-        ' TileCount is the same field the X-Y tab uses, so this replaces the X-Y count until a
-        ' coordinate box loses focus again.
+        ' CountFiles counts into TileCount, the field the X-Y tab uses, so the X-Y count is put
+        ' back once this job has been given the file count.
+        Dim XYTileCount As Integer = TileCount
         TileCount = 0
         CountFiles(New DirectoryInfo(DirectoryTB.Text))
 
@@ -382,6 +383,7 @@ Public Class Form1
         End With
 
         Call UpdateTotalTileCount(TileCount)
+        TileCount = XYTileCount
 
         NewUpdatingForm.Show()
 

@@ -11,6 +11,27 @@ Friend Module Ui
     Friend ReadOnly Home As String = MakeHome()
     Friend ReadOnly SettingsDir As String = Home & "/config/TileDownloader/"
 
+    ''' <summary>The stand-in tile server, run in this process on a free loopback port.</summary>
+    Friend ReadOnly TileServerAddress As String = StartTileServer()
+
+    Private Function StartTileServer() As String
+        Dim FreePort As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        FreePort.Start()
+        Dim Port As String = CType(FreePort.LocalEndpoint, Net.IPEndPoint).Port
+        FreePort.Stop()
+        Call New Threading.Thread(Sub() TileServer.TileServerProgram.Main({Port})) With {.IsBackground = True}.Start()
+        For Attempt As Integer = 1 To 100
+            Try
+                Using Client As New Net.Sockets.TcpClient("127.0.0.1", Port)
+                    Exit For
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(50)
+            End Try
+        Next
+        Return "http://127.0.0.1:" & Port & "/"
+    End Function
+
     Private Function MakeHome() As String
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "TileDownloaderTests" & Guid.NewGuid.ToString("N"))
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Folder & "/config")
@@ -59,7 +80,9 @@ Friend Module Ui
 
     ''' <summary>Empties the settings folder and My.Settings, then writes TileServers.xml when servers are given.</summary>
     Sub Reset(ParamArray Servers As TileServerClass())
-        If Directory.Exists(SettingsDir) Then Directory.Delete(SettingsDir, True)
+        For Each Folder As String In {SettingsDir, Home & "/tiles"}
+            If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
+        Next
         Directory.CreateDirectory(SettingsDir)
         With Settings
             .Directory = ""
@@ -82,6 +105,41 @@ Friend Module Ui
         Main.Show()
         Pump(Function() Main.ServerCB.SelectedIndex >= 0)
         Return Main
+    End Function
+
+    ''' <summary>Types a tile range into the X-Y tab, a box at a time, as a user would.</summary>
+    Sub EnterRange(Main As Form1, MinX As Integer, MaxX As Integer, MinY As Integer, MaxY As Integer)
+        Main.TabControl1.SelectedTab = Main.XYTab
+        For Each Entry As Tuple(Of TextBox, Integer) In {Tuple.Create(Main.MinXTB, MinX), Tuple.Create(Main.MaxXTB, MaxX), Tuple.Create(Main.MinYTB, MinY), Tuple.Create(Main.MaxYTB, MaxY)}
+            Entry.Item1.Focus()
+            Entry.Item1.Text = Entry.Item2
+            Application.DoEvents()
+        Next
+        Main.DirectoryTB.Focus()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks a tab's button that opens a DownloadingForm, and pumps messages until that form closes.</summary>
+    Function RunJob(Start As Button, Optional Watch As Action(Of DownloadingForm) = Nothing) As DownloadingForm
+        Dim Tab As TabPage = Start.Parent
+        CType(Tab.Parent, TabControl).SelectedTab = Tab
+        Start.PerformClick()
+        Dim Job As DownloadingForm = Application.OpenForms.OfType(Of DownloadingForm).Last
+        If Watch IsNot Nothing Then Watch(Job)
+        Pump(Function() Job.IsDisposed, 60)
+        Return Job
+    End Function
+
+    ''' <summary>The tiles under the download folder's server folder, as "z/x/y.png".</summary>
+    Function TileFiles(ServerName As String) As String()
+        Dim Folder As String = Home & "/tiles/" & ServerName & "/"
+        If Not Directory.Exists(Folder) Then Return {}
+        Return Directory.GetFiles(Folder, "*", SearchOption.AllDirectories).Select(Function(File) File.Substring(Folder.Length)).OrderBy(Function(Name) Name).ToArray
+    End Function
+
+    ''' <summary>Form1's running taskbar totals: tiles to do and tiles done.</summary>
+    Function Totals(Main As Form1) As Integer()
+        Return {"TotalTileCount", "TotalTileDownloaded"}.Select(Function(Name) CInt(GetType(Form1).GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Main))).ToArray
     End Function
 
     Function ItemTexts(List As ListView) As String()
