@@ -859,7 +859,19 @@ Public Class Form1
 
 #Region "Errors tab"
     Private Sub UnTickAllCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnTickAllCheckBox.CheckedChanged
+        For Each TileInformation As ListViewItem In ErrorsListView.Items
+            TileInformation.Checked = UnTickAllCheckBox.Checked
+        Next
+    End Sub
 
+    Private Sub ToggleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToggleButton.Click
+        For Each TileInformation As ListViewItem In ErrorsListView.Items
+            TileInformation.Checked = Not TileInformation.Checked
+        Next
+    End Sub
+
+    Private Sub ClearButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearButton.Click
+        ErrorsListView.Items.Clear()
     End Sub
 
     ''' <summary>

@@ -119,11 +119,16 @@ Friend Module Ui
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Clicks a button on a tab page, with that tab shown.</summary>
+    Sub Click(TabButton As Button)
+        Dim Tab As TabPage = TabButton.Parent
+        CType(Tab.Parent, TabControl).SelectedTab = Tab
+        TabButton.PerformClick()
+    End Sub
+
     ''' <summary>Clicks a tab's button that opens a DownloadingForm, and pumps messages until that form closes.</summary>
     Function RunJob(Start As Button, Optional Watch As Action(Of DownloadingForm) = Nothing) As DownloadingForm
-        Dim Tab As TabPage = Start.Parent
-        CType(Tab.Parent, TabControl).SelectedTab = Tab
-        Start.PerformClick()
+        Click(Start)
         Dim Job As DownloadingForm = Application.OpenForms.OfType(Of DownloadingForm).Last
         If Watch IsNot Nothing Then Watch(Job)
         Pump(Function() Job.IsDisposed, 60)
