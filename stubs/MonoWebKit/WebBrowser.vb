@@ -32,7 +32,6 @@ Namespace Mono.WebKit
 
     Friend Class PageState
         Public Page As String = ""
-        Public Document As Object
         Public LoadFinished As LoadFinishedEventHandler
     End Class
 
@@ -67,18 +66,20 @@ Namespace Mono.WebKit
                 Case "add_LoadFinished"
                     State.LoadFinished = [Delegate].Combine(State.LoadFinished, CallMessage.Args(0))
                 Case "get_Document"
-                    If State.Document Is Nothing Then State.Document = New PageProxy(GetType(IDocument), State).GetTransparentProxy()
-                    Result = State.Document
+                    Result = New PageProxy(GetType(IDocument), State).GetTransparentProxy()
                 Case "get_DocumentElement"
                     Result = New PageProxy(GetType(IElement), State).GetTransparentProxy()
+                Case "get_Navigation"
+                    Result = New PageProxy(GetType(INavigation), State).GetTransparentProxy()
                 Case "get_OuterHTML"
                     Result = State.Page
                 Case "set_OuterHTML", "Render"
-                    If TypeOf CallMessage.Args(0) Is String AndAlso CallMessage.ArgCount = 1 Then
-                        'Keep the page, then tell the WebBrowser that it has loaded
+                    If CallMessage.ArgCount = 1 AndAlso TypeOf CallMessage.Args(0) Is String Then
                         State.Page = CallMessage.Args(0)
-                        If State.LoadFinished IsNot Nothing Then State.LoadFinished(Nothing, New LoadFinishedEventArgs("about:blank"))
+                        Loaded()
                     End If
+                Case "Reload"
+                    Loaded()
                 Case "InvokeScript"
                     Result = RunScript(CallMessage.Args(0))
                 Case Else
@@ -87,6 +88,11 @@ Namespace Mono.WebKit
             End Select
             Return New ReturnMessage(Result, Nothing, 0, Nothing, CallMessage)
         End Function
+
+        ''' <summary>Tells the WebBrowser that the page has loaded: until then its Document is Nothing.</summary>
+        Private Sub Loaded()
+            State.LoadFinished?.Invoke(Nothing, New LoadFinishedEventArgs("about:blank"))
+        End Sub
 
         ''' <summary>Answers a call such as eval ('switchmap("address")'); from the kept page.</summary>
         Private Function RunScript(Script As String) As String
