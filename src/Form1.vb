@@ -160,12 +160,12 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' If the user answers Yes and saving fails, the handler returns without setting e.Cancel.
-        ' The form still closes, and the settings below are not written.
+        ' If the user answers Yes and saving fails, the form stays open, as it does for Cancel.
         If ServerListSaved = False Then
             Dim AnswerGiven As MsgBoxResult = MsgBox("The list of server details has not been saved.  Save now?", MsgBoxStyle.YesNoCancel, "Save details")
             If AnswerGiven = MsgBoxResult.Yes Then
                 If Not SaveB_Click(Nothing, Nothing) Then
+                    e.Cancel = True
                     Exit Sub
                 End If
             ElseIf AnswerGiven = MsgBoxResult.Cancel Then
@@ -1044,9 +1044,10 @@ Public Class Form1
 
     Private Sub CheckNowButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckNowButton.Click
         LatestVersionLabel.Text = "Checking.."
+        ' The button stays disabled until the check's thread ends and enables it again, so only
+        ' one check runs at a time.
+        CheckNowButton.Enabled = False
         VersionCheck = New VersionCheckContainer(Me)
-        ' Each click starts a new thread and replaces VersionCheck. An older thread keeps running
-        ' until it finishes on its own.
         SecondThread = New Threading.Thread(AddressOf VersionCheck.CheckVersion)
         SecondThread.Name = "CheckVersionManual"
         SecondThread.Start()

@@ -25,7 +25,7 @@ Public Class UpdateDialog
         Me.CancelButton = Nothing
 
         ExecutablePath = Application.ExecutablePath
-        ExecutablePath = ExecutablePath.Remove(ExecutablePath.LastIndexOf("\"), ExecutablePath.Count - ExecutablePath.LastIndexOf("\"))
+        ExecutablePath = ExecutablePath.Remove(ExecutablePath.LastIndexOf(IO.Path.DirectorySeparatorChar), ExecutablePath.Count - ExecutablePath.LastIndexOf(IO.Path.DirectorySeparatorChar))
         Try
             FS = New IO.FileStream(My.Computer.FileSystem.SpecialDirectories.Temp & "\TileDownloaderUpdater.exe", IO.FileMode.Create)
         Catch ex As Exception

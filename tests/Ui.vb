@@ -61,7 +61,7 @@ Friend Module Ui
             End Sub)
         Worker.SetApartmentState(Threading.ApartmentState.STA)
         Worker.Start()
-        If Not Worker.Join(180000) Then Throw New TimeoutException("The test's thread did not end")
+        If Not Worker.Join(90000) Then Throw New TimeoutException("The test's thread did not end")
         If Failure IsNot Nothing Then ExceptionDispatchInfo.Capture(Failure).Throw()
     End Sub
 
@@ -152,22 +152,21 @@ Friend Module Ui
     End Function
 
     ''' <summary>
-    ''' Answers the next modal dialog that has a button with this text: Fill runs on the dialog, then
-    ''' the button is clicked.
+    ''' Answers modal dialogs in turn: each step waits until the newest open modal dialog has the
+    ''' step's title, runs Fill on it (when given) and clicks the button with the step's text.
     ''' </summary>
-    Sub Answer(ButtonText As String, Optional Fill As Action(Of Form) = Nothing)
+    Sub Answer(ParamArray Steps As (Title As String, ButtonText As String, Fill As Action(Of Form))())
+        Dim Pending As New Queue(Of (Title As String, ButtonText As String, Fill As Action(Of Form)))(Steps)
         Dim Poll As New Timer With {.Interval = 50}
         AddHandler Poll.Tick,
             Sub()
-                For Each Dialog As Form In Application.OpenForms
-                    Dim Found As Button = FindButton(Dialog, ButtonText)
-                    If Dialog.Modal AndAlso Dialog.Visible AndAlso Found IsNot Nothing Then
-                        Poll.Dispose()
-                        If Fill IsNot Nothing Then Fill(Dialog)
-                        Found.PerformClick()
-                        Exit Sub
-                    End If
-                Next
+                Dim Dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(Open) Open.Modal AndAlso Open.Visible)
+                If Pending.Count = 0 OrElse Dialog Is Nothing OrElse Dialog.Text <> Pending.Peek.Title Then Exit Sub
+                Dim Current = Pending.Dequeue
+                If Pending.Count = 0 Then Poll.Dispose()
+                If Current.Fill IsNot Nothing Then Current.Fill(Dialog)
+                'Clicked after this tick, so that a dialog that the click opens gets its ticks
+                Dialog.BeginInvoke(New Action(AddressOf FindButton(Dialog, Current.ButtonText).PerformClick))
             End Sub
         Poll.Start()
     End Sub

@@ -1,0 +1,137 @@
+Public Class SettingsTests
+    Private Function Fill(Name As String, Address As String, Optional Pause As Integer = 0, Optional Every As Integer = 0) As Action(Of Form)
+        Return Sub(Dialog)
+                   With CType(Dialog, AddEditServer)
+                       .NameTB.Text = Name
+                       .AddressTB.Text = Address
+                       .PauseNUD.Value = Pause
+                       .EveryNUD.Value = Every
+                   End With
+               End Sub
+    End Function
+
+    Private Function Rows(Main As Form1) As String()
+        Return Main.ServersLV.Items.Cast(Of ListViewItem).Select(Function(Item) String.Join(" ", Item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(SubItem) SubItem.Text))).ToArray
+    End Function
+
+    Private Function Names(Main As Form1) As String()
+        Return Main.TileServerList.Select(Function(Listed) Listed.Name & " " & Listed.Address & " " & Listed.Pause & " " & Listed.Every).ToArray
+    End Function
+
+    <Fact>
+    Sub AddServerRefusesABadEntryThenAddsAGoodOneInNameOrder()
+        Run(Sub()
+                Reset(Server("Beta", "http://beta.test/"))
+                Dim Main As Form1 = StartForm1()
+                Answer(("Add a new tile server", "OK", Fill("", "http://alpha.test")), ("Error", "OK", Nothing),
+                       ("Add a new tile server", "OK", Fill("Alpha", "alpha.test")), ("Error", "OK", Nothing),
+                       ("Add a new tile server", "OK", Fill("Alpha", "http://alpha.test", 2, 3)))
+                Click(Main.AddServerB)
+                Assert.Equal({"Alpha http://alpha.test/ 2 3", "Beta http://beta.test/ 0 0"}, Rows(Main))
+                Assert.Equal(Rows(Main), Names(Main))
+                Assert.Equal({"Alpha", "Beta"}, Main.ServerCB.Items.Cast(Of String))
+                Assert.Equal("Settings*", Main.SettingsTab.Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Sub EditAndDeleteKeepTheListsInStepAndSaveListIsLoadedOnTheNextStart()
+        Run(Sub()
+                Reset(Server("Alpha", "http://alpha.test/"), Server("Beta", "http://beta.test/"), Server("Gamma", "http://gamma.test/"))
+                Dim Main As Form1 = StartForm1()
+                Main.TabControl1.SelectedTab = Main.SettingsTab
+                Main.ServersLV.Items(0).Selected = True
+                Answer(("Edit the tile server details", "OK", Fill("Delta", "http://delta.test", 4, 5)))
+                Click(Main.EditServerB)
+                Assert.Equal({"Beta http://beta.test/ 0 0", "Delta http://delta.test/ 4 5", "Gamma http://gamma.test/ 0 0"}, Rows(Main))
+                Assert.Equal(Rows(Main), Names(Main))
+                Assert.Equal({"Beta", "Delta", "Gamma"}, Main.ServerCB.Items.Cast(Of String))
+
+                Main.ServersLV.Items(0).Selected = True
+                Answer(("Delete server", "OK", Nothing))
+                Click(Main.DeleteServerB)
+                Assert.Equal({"Delta http://delta.test/ 4 5", "Gamma http://gamma.test/ 0 0"}, Rows(Main))
+                Assert.Equal(Rows(Main), Names(Main))
+                Assert.Equal({"Delta", "Gamma"}, Main.ServerCB.Items.Cast(Of String))
+                Assert.Equal("Settings*", Main.SettingsTab.Text)
+
+                Click(Main.SaveB)
+                Assert.Equal("Settings", Main.SettingsTab.Text)
+                Main.Close()
+                Dim Second As Form1 = StartForm1()
+                Assert.Equal({"Delta http://delta.test/ 4 5", "Gamma http://gamma.test/ 0 0"}, Rows(Second))
+                Assert.Equal("Settings", Second.SettingsTab.Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Sub TheLastServerCannotBeDeleted()
+        Run(Sub()
+                Reset()
+                Dim Main As Form1 = StartForm1()
+                Main.TabControl1.SelectedTab = Main.SettingsTab
+                Main.ServersLV.Items(0).Selected = True
+                Answer(("Error", "OK", Nothing))
+                Click(Main.DeleteServerB)
+                Assert.Equal({"OpenStreetMap"}, ItemTexts(Main.ServersLV))
+                Assert.Equal("Settings", Main.SettingsTab.Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Sub ClosingWithAnUnsavedListAsks()
+        Run(Sub()
+                Reset(Server("Alpha", "http://alpha.test/"), Server("Beta", "http://beta.test/"))
+                Dim Saved As String = File.ReadAllText(SettingsDir & "TileServers.xml")
+                Dim Main As Form1 = StartForm1()
+                Main.TabControl1.SelectedTab = Main.SettingsTab
+                Main.ServersLV.Items(1).Selected = True
+                Answer(("Delete server", "OK", Nothing))
+                Click(Main.DeleteServerB)
+
+                Answer(("Save details", "Cancel", Nothing))
+                Main.Close()
+                Assert.False(Main.IsDisposed)
+
+                'A folder where the list must go makes the save fail
+                File.Delete(SettingsDir & "TileServers.xml")
+                Directory.CreateDirectory(SettingsDir & "TileServers.xml")
+                Answer(("Save details", "Yes", Nothing), ("Error", "OK", Nothing))
+                Main.Close()
+                Assert.False(Main.IsDisposed)
+                Directory.Delete(SettingsDir & "TileServers.xml")
+                File.WriteAllText(SettingsDir & "TileServers.xml", Saved)
+
+                Answer(("Save details", "No", Nothing))
+                Main.Close()
+                Assert.True(Main.IsDisposed)
+                Assert.Equal(Saved, File.ReadAllText(SettingsDir & "TileServers.xml"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Sub CheckNowWithoutANetworkSaysSoAndWaitsForTheCheckToEnd()
+        Run(Sub()
+                Reset()
+                Dim Main As Form1 = StartForm1()
+                Click(Main.CheckNowButton)
+                Assert.False(Main.CheckNowButton.Enabled)
+                Assert.Equal("Checking..", Main.LatestVersionLabel.Text)
+                Pump(Function() Main.CheckNowButton.Enabled)
+                Assert.Contains("Unable to check for updates.", Main.FeedbackTB.Text)
+                Assert.Equal("Unable to retrieve information", Main.LatestVersionLabel.Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Sub UpdateNowReportsAFailedDownloadOfTheUpdater()
+        Run(Sub()
+                Dim Dialog As New UpdateDialog
+                Dialog.Show()
+                Answer(("Update Failed", "OK", Nothing))
+                Dialog.UpdateNow_Button.PerformClick()
+                Pump(Function() Dialog.IsDisposed)
+                Assert.False(File.Exists(Path.GetTempPath() & "TileDownloaderUpdater.exe"))
+            End Sub)
+    End Sub
+End Class
