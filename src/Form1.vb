@@ -1038,8 +1038,13 @@ Public Class Form1
     End Sub
 
     Private Sub AboutRichTextBox_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles AboutRichTextBox.LinkClicked
-        ' This opens the link with the system's default handler for that kind of link.
-        System.Diagnostics.Process.Start(e.LinkText)
+        ' This opens the link with the system's default handler for that kind of link. On Unix,
+        ' where Mono hands no link to one, xdg-open is started with the link.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", e.LinkText)
+        Else
+            System.Diagnostics.Process.Start(e.LinkText)
+        End If
     End Sub
 
     Private Sub CheckNowButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckNowButton.Click

@@ -124,6 +124,22 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Sub TheAboutLinkIsHandedToTheBrowser()
+        Run(Sub()
+                Reset()
+                Dim Opened As String = Home & "/opened.txt"
+                File.WriteAllText(Home & "/browser.sh", "printf %s ""$*"" > " & Opened & ".part && mv " & Opened & ".part " & Opened & vbLf)
+                Environment.SetEnvironmentVariable("BROWSER", "sh " & Home & "/browser.sh")
+                Dim Main As Form1 = StartForm1()
+                Dim Link As String = Text.RegularExpressions.Regex.Match(Main.AboutRichTextBox.Text, "https?://\S+").Value
+                GetType(RichTextBox).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main.AboutRichTextBox, {New LinkClickedEventArgs(Link)})
+                Pump(Function() File.Exists(Opened))
+                Assert.Equal(Link, File.ReadAllText(Opened))
+                Environment.SetEnvironmentVariable("BROWSER", Nothing)
+            End Sub)
+    End Sub
+
+    <Fact>
     Sub UpdateNowReportsAFailedDownloadOfTheUpdater()
         Run(Sub()
                 Dim Dialog As New UpdateDialog
