@@ -224,6 +224,7 @@ Public Class Form1
             End With
             TileServerList.Add(DefaultServer)
         End If
+        TileServerList.Sort(New TileServerClassComparer) 'ServerCB sorts itself, so ServersLV must be filled in the same order
         For Each TheServer As TileServerClass In TileServerList
             Dim NewListViewItem As New ListViewItem(TheServer.Name)
             With NewListViewItem

@@ -48,7 +48,7 @@ Class TileServerClassComparer
     Public Function Compare(ByVal x As TileServerClass, ByVal y As TileServerClass) As Integer Implements System.Collections.Generic.IComparer(Of TileServerClass).Compare
         If x.Name = y.Name Then
             Return 0
-        ElseIf x.Name < y.Name Then
+        ElseIf String.Compare(x.Name, y.Name) < 0 Then 'Culture order, as ServersLV and ServerCB sort
             Return -1
         Else
             Return 1

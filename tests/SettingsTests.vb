@@ -14,9 +14,21 @@ Public Class SettingsTests
         Return Main.ServersLV.Items.Cast(Of ListViewItem).Select(Function(Item) String.Join(" ", Item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(SubItem) SubItem.Text))).ToArray
     End Function
 
-    Private Function Names(Main As Form1) As String()
-        Return Main.TileServerList.Select(Function(Listed) Listed.Name & " " & Listed.Address & " " & Listed.Pause & " " & Listed.Every).ToArray
+    Private Function Names(Servers As List(Of TileServerClass)) As String()
+        Return Servers.Select(Function(Listed) Listed.Name & " " & Listed.Address & " " & Listed.Pause & " " & Listed.Every).ToArray
     End Function
+
+    ''' <summary>The servers in the saved TileServers.xml, as Names gives them.</summary>
+    Private Function SavedNames() As String()
+        Using Stream As New FileStream(SettingsDir & "TileServers.xml", FileMode.Open)
+            Return Names(New Xml.Serialization.XmlSerializer(GetType(List(Of TileServerClass))).Deserialize(Stream))
+        End Using
+    End Function
+
+    Private Sub SelectServer(Main As Form1, Name As String)
+        Main.TabControl1.SelectedTab = Main.SettingsTab
+        Main.ServersLV.Items.Cast(Of ListViewItem).Single(Function(Item) Item.Text = Name).Selected = True
+    End Sub
 
     <Fact>
     Sub AddServerRefusesABadEntryThenAddsAGoodOneInNameOrder()
@@ -28,7 +40,7 @@ Public Class SettingsTests
                        ("Add a new tile server", "OK", Fill("Alpha", "http://alpha.test", 2, 3)))
                 Click(Main.AddServerB)
                 Assert.Equal({"Alpha http://alpha.test/ 2 3", "Beta http://beta.test/ 0 0"}, Rows(Main))
-                Assert.Equal(Rows(Main), Names(Main))
+                Assert.Equal(Rows(Main), Names(Main.TileServerList))
                 Assert.Equal({"Alpha", "Beta"}, Main.ServerCB.Items.Cast(Of String))
                 Assert.Equal("Settings*", Main.SettingsTab.Text)
             End Sub)
@@ -44,14 +56,14 @@ Public Class SettingsTests
                 Answer(("Edit the tile server details", "OK", Fill("Delta", "http://delta.test", 4, 5)))
                 Click(Main.EditServerB)
                 Assert.Equal({"Beta http://beta.test/ 0 0", "Delta http://delta.test/ 4 5", "Gamma http://gamma.test/ 0 0"}, Rows(Main))
-                Assert.Equal(Rows(Main), Names(Main))
+                Assert.Equal(Rows(Main), Names(Main.TileServerList))
                 Assert.Equal({"Beta", "Delta", "Gamma"}, Main.ServerCB.Items.Cast(Of String))
 
                 Main.ServersLV.Items(0).Selected = True
                 Answer(("Delete server", "OK", Nothing))
                 Click(Main.DeleteServerB)
                 Assert.Equal({"Delta http://delta.test/ 4 5", "Gamma http://gamma.test/ 0 0"}, Rows(Main))
-                Assert.Equal(Rows(Main), Names(Main))
+                Assert.Equal(Rows(Main), Names(Main.TileServerList))
                 Assert.Equal({"Delta", "Gamma"}, Main.ServerCB.Items.Cast(Of String))
                 Assert.Equal("Settings*", Main.SettingsTab.Text)
 
@@ -61,6 +73,26 @@ Public Class SettingsTests
                 Dim Second As Form1 = StartForm1()
                 Assert.Equal({"Delta http://delta.test/ 4 5", "Gamma http://gamma.test/ 0 0"}, Rows(Second))
                 Assert.Equal("Settings", Second.SettingsTab.Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Sub EditAndDeleteChangeTheChosenServerWhenNamesDifferInCase()
+        Run(Sub()
+                'The order that an ordinal sort saved: capitals before small letters
+                Reset(Server("OSM mirror", "http://mirror.test/"), Server("OpenStreetMap", "http://osm.test/", 1))
+                Dim Main As Form1 = StartForm1()
+                SelectServer(Main, "OpenStreetMap")
+                Answer(("Edit the tile server details", "OK", Fill("OpenStreetMap", "http://osm.test/", 3)))
+                Click(Main.EditServerB)
+                Click(Main.SaveB)
+                Assert.Equal({"OpenStreetMap http://osm.test/ 3 0", "OSM mirror http://mirror.test/ 0 0"}, SavedNames())
+
+                SelectServer(Main, "OSM mirror")
+                Answer(("Delete server", "OK", Nothing))
+                Click(Main.DeleteServerB)
+                Click(Main.SaveB)
+                Assert.Equal({"OpenStreetMap http://osm.test/ 3 0"}, SavedNames())
             End Sub)
     End Sub
 
