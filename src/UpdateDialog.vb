@@ -31,6 +31,7 @@ Public Class UpdateDialog
         Catch ex As Exception
             MsgBox("The following error occured whilst trying to download the updater:" & vbNewLine & vbNewLine & ex.Message & vbNewLine & vbNewLine & "You can restart TileDownloader to try again, but if this keeps happening, please let me know.", MsgBoxStyle.Exclamation, "Update Failed")
             Me.Close()
+            Exit Sub
         End Try
         
         Dim TheDownloader As New UpdateDownloadContainer(Me)
@@ -99,5 +100,13 @@ Public Class UpdateDialog
             MsgBox("Downloading cancelled.  However, the partially downloaded file could not be deleted." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, "Cancelled")
         End Try
         Me.Close()
+    End Sub
+
+    Private Sub UpdateDialog_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        'The updater file is still open only when the window is closed by its close box during the download; stop the download and release the file:
+        If FS IsNot Nothing AndAlso FS.CanWrite Then
+            SecondThread.Abort()
+            FS.Close()
+        End If
     End Sub
 End Class

@@ -171,15 +171,44 @@ Public Class SettingsTests
             End Sub)
     End Sub
 
+    ''' <summary>Counts the requests for the updater, and fails each as a host that cannot be reached.</summary>
+    Private Class UpdaterRequests
+        Implements Net.IWebRequestCreate
+        Friend Shared Count As Integer
+
+        Public Function Create(Address As Uri) As Net.WebRequest Implements Net.IWebRequestCreate.Create
+            Threading.Interlocked.Increment(Count)
+            Throw New Net.WebException("The host cannot be reached")
+        End Function
+    End Class
+
     <Fact>
     Sub UpdateNowReportsAFailedDownloadOfTheUpdater()
         Run(Sub()
+                Net.WebRequest.RegisterPrefix("https://sourceforge.net/projects/tiledownloader/files/LatestVersion/TileDownloaderUpdater.exe", New UpdaterRequests)
+                Dim Updater As String = Path.GetTempPath() & "TileDownloaderUpdater.exe"
                 Dim Dialog As New UpdateDialog
                 Dialog.Show()
                 Answer(("Update Failed", "OK", Nothing))
                 Dialog.UpdateNow_Button.PerformClick()
                 Pump(Function() Dialog.IsDisposed)
-                Assert.False(File.Exists(Path.GetTempPath() & "TileDownloaderUpdater.exe"))
+                Assert.False(File.Exists(Updater))
+                Assert.Equal(1, UpdaterRequests.Count)
+
+                'A folder where the updater must go: that is reported, and nothing is downloaded
+                Directory.CreateDirectory(Updater)
+                Try
+                    Dialog = New UpdateDialog
+                    Dialog.Show()
+                    Answer(("Update Failed", "OK", Nothing))
+                    Dialog.UpdateNow_Button.PerformClick()
+                    Assert.True(Dialog.IsDisposed)
+                    Dim Later As Date = Now.AddSeconds(1)
+                    Pump(Function() Now > Later)
+                    Assert.Equal(1, UpdaterRequests.Count)
+                Finally
+                    Directory.Delete(Updater)
+                End Try
             End Sub)
     End Sub
 End Class
