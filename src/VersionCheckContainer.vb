@@ -27,7 +27,7 @@ Friend Class VersionCheckContainer
                 ParentForm.Invoke(ParentForm.TextBoxUpdaterDelegate, "Your version of TileDownloader is up to date.  :-)" & vbNewLine)
                 ParentForm.Invoke(ParentForm.CheckNowButtonActivator)
                 Exit Sub
-            ElseIf LatestVersion < CurrentVersion.ToString Then
+            ElseIf New Version(LatestVersion) < CurrentVersion Then
                 MsgBox("This version of TileDownloader somehow seems to be newer than the one available online." & vbNewLine & "This shouldn't happen! please let me know.", MsgBoxStyle.Exclamation, "Version Mismatch")
                 ParentForm.Invoke(ParentForm.CheckNowButtonActivator)
                 Exit Sub
