@@ -349,13 +349,23 @@ Public Class Form1
         'This procedure handles the update of newly added servers or servers which have patchy coverage
         'so it's useful to have all the tiles from a given server available locally
 
+        If DirectoryTB.Text = "" Then
+            MsgBox("Please specify a location to download to", MsgBoxStyle.Critical, "Error")
+            DirectoryTB.Focus()
+            Exit Sub
+        End If
+
         'First count up the number of tiles on the hard disk already:
         FeedbackTB.AppendText("Counting tiles.." & vbCrLf)
         ' CountFiles counts into TileCount, the field the X-Y tab uses, so the X-Y count is put
         ' back once this job has been given the file count.
         Dim XYTileCount As Integer = TileCount
         TileCount = 0
-        CountFiles(New DirectoryInfo(DirectoryTB.Text))
+        ' Only the chosen server's folder is updated, so only its files are counted; a folder that
+        ' does not exist holds none.
+        If My.Computer.FileSystem.DirectoryExists(DirectoryTB.Text & "/" & ServerCB.SelectedItem.ToString) Then
+            CountFiles(New DirectoryInfo(DirectoryTB.Text & "/" & ServerCB.SelectedItem.ToString))
+        End If
 
         Dim NewUpdatingForm As New DownloadingForm
 

@@ -71,6 +71,15 @@ Public Class DownloadTests
     Sub UpdateAllSkipsNewerLocalCopiesAndFetchesOlderOnes()
         Run(Sub()
                 Dim Main As Form1 = StartWithTileServer()
+                Main.DirectoryTB.Text = ""
+                Answer(("Error", "OK", Nothing))
+                Click(Main.UpdateB)
+                Assert.Empty(Application.OpenForms.OfType(Of DownloadingForm))
+                'Nothing downloaded yet: the folder does not exist, so there is nothing to update
+                Main.DirectoryTB.Text = Home & "/tiles"
+                RunJob(Main.UpdateB)
+                Assert.EndsWith("Update complete. 0 tiles updated, 0 tiles skipped." & vbCrLf, Main.FeedbackTB.Text)
+
                 EnterRange(Main, 20, 20, 20, 21)
                 RunJob(Main.DownloadB)
                 Dim OldCopy As String = Home & "/tiles/Local/5/20/21.png"
