@@ -282,14 +282,14 @@ Class DownloaderContainer
             TenThePowerOfZoom = 2 ^ Zoom
             ' Both axes map linearly, so the bounds must be in the units of MaxExtent, with
             ' -MaxExtent..+MaxExtent spanning the grid. Example at zoom 2 with MinLon =
-            ' -MaxExtent/2 and MaxLon = 0: MinX = floor(0.25*4) = 1 and MaxX = floor(0.5*4) + 1 =
-            ' 3. Nothing clamps the result, so MaxLon = +MaxExtent gives MaxX = 2^z + 1.
-            MaxX = Math.Floor((MaxLon + MaxExtent) / (2 * MaxExtent) * TenThePowerOfZoom) + 1
+            ' -MaxExtent/2 and MaxLon = 0: MinX = floor(0.25*4) = 1 and MaxX = floor(0.5*4) = 2.
+            ' Nothing clamps the result, so MaxLon = +MaxExtent gives MaxX = 2^z.
+            MaxX = Math.Floor((MaxLon + MaxExtent) / (2 * MaxExtent) * TenThePowerOfZoom)
             MinX = Math.Floor((MinLon + MaxExtent) / (2 * MaxExtent) * TenThePowerOfZoom)
             ' Rows count down from the top edge. MaxLat therefore gives MinY, and MinLat gives
-            ' MaxY plus one.
+            ' MaxY.
             MinY = Math.Floor((1 - ((MaxLat + MaxExtent) / (2 * MaxExtent))) * TenThePowerOfZoom)
-            MaxY = Math.Floor((1 - ((MinLat + MaxExtent) / (2 * MaxExtent))) * TenThePowerOfZoom) + 1
+            MaxY = Math.Floor((1 - ((MinLat + MaxExtent) / (2 * MaxExtent))) * TenThePowerOfZoom)
             DownloadGeneric()
         Next
         Dim Success As String

@@ -573,17 +573,16 @@ Public Class Form1
                 ' The bounds are in the map's projected units. Adding MaxExtent and dividing by
                 ' 2*MaxExtent maps them onto 0..1 across the world, which is then scaled by the
                 ' tile count per side. Example at zoom 5 (32 tiles): MinLon = -MaxExtent/2 gives
-                ' LeftX = floor(0.25*32) = 8. MaxLon = 0 gives RightX = floor(0.5*32)+1 = 17. That
-                ' is 17-8+1 = 10 columns.
+                ' LeftX = floor(0.25*32) = 8. MaxLon = 0 gives RightX = floor(0.5*32) = 16. That
+                ' is 16-8+1 = 9 columns.
                 Dim NoOfTiles As Integer = 2 ^ CInt(ZoomLevelsCLB.Items(i))
-                RightX = Math.Floor((MaxLon + MaxExtent) / (2 * MaxExtent) * NoOfTiles) + 1
+                RightX = Math.Floor((MaxLon + MaxExtent) / (2 * MaxExtent) * NoOfTiles)
                 LeftX = Math.Floor((MinLon + MaxExtent) / (2 * MaxExtent) * NoOfTiles)
                 ' This Y index counts up from the southern edge. Only the difference between
                 ' BottomY and TopY is used, so the count equals the one from north-origin tile
-                ' numbering. Because RightX and BottomY carry an extra +1, a box lying inside one
-                ' tile counts 2 columns by 2 rows.
+                ' numbering. A box lying inside one tile counts 1 column by 1 row.
                 TopY = Math.Floor((MinLat + MaxExtent) / (2 * MaxExtent) * NoOfTiles)
-                BottomY = Math.Floor((MaxLat + MaxExtent) / (2 * MaxExtent) * NoOfTiles) + 1
+                BottomY = Math.Floor((MaxLat + MaxExtent) / (2 * MaxExtent) * NoOfTiles)
                 TileCountSlippy = TileCountSlippy + ((RightX - LeftX + 1) * (BottomY - TopY + 1))
             End If
         Next

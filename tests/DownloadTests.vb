@@ -59,11 +59,11 @@ Public Class DownloadTests
                 Main.MaxLat = 1000000
                 Main.ZoomLevelsCLB.SetItemChecked(0, True)
                 Main.UpdateTileCountSlippy()
-                Assert.Equal("6 tiles to download", Main.NoOfTilesL.Text)
+                Assert.Equal("2 tiles to download", Main.NoOfTilesL.Text)
                 Assert.True(Main.DownloadSlippyB.Enabled)
                 RunJob(Main.DownloadSlippyB)
-                Assert.Equal({"5/10/15.png", "5/10/16.png", "5/8/15.png", "5/8/16.png", "5/9/15.png", "5/9/16.png"}, TileFiles("Local"))
-                Assert.EndsWith("Download complete. 6 tiles updated, 0 tiles skipped." & vbCrLf, Main.FeedbackTB.Text)
+                Assert.Equal({"5/8/15.png", "5/9/15.png"}, TileFiles("Local"))
+                Assert.EndsWith("Download complete. 2 tiles updated, 0 tiles skipped." & vbCrLf, Main.FeedbackTB.Text)
             End Sub)
     End Sub
 
