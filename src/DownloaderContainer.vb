@@ -43,39 +43,39 @@ Class DownloaderContainer
         ' download. A negative Every never reaches 0, so it never pauses.
         EveryCounter = Every
         DownloadGeneric()
-        Dim Success As String
-        Dim Failure As String
+        Dim UpdatedPlural As String
+        Dim SkippedPlural As String
         If TilesUpdated = 1 Then
-            Success = ""
+            UpdatedPlural = ""
         Else
-            Success = "s"
+            UpdatedPlural = "s"
         End If
         If TilesSkipped = 1 Then
-            Failure = ""
+            SkippedPlural = ""
         Else
-            Failure = "s"
+            SkippedPlural = "s"
         End If
-        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Download complete. " & TilesUpdated & " tile" & Success & " updated, " & TilesSkipped & " tile" & Failure & " skipped." & vbCrLf})
+        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Download complete. " & TilesUpdated & " tile" & UpdatedPlural & " updated, " & TilesSkipped & " tile" & SkippedPlural & " skipped." & vbCrLf})
         ParentForm.Invoke(ParentForm.CallDownloadingCompleteDelegate)
     End Sub
     ''' <summary>
     ''' Fetches every tile of the current Zoom from MinX..MaxX and MinY..MaxY, both inclusive, into
-    ''' LocalDirectory/Zoom/x/y.png. RangeFound set to True means the tile is skipped.
+    ''' LocalDirectory/Zoom/x/y.png. TileUpToDate set to True means the tile is skipped.
     ''' </summary>
     Private Sub DownloadGeneric()
-        Dim Response As HttpWebRequest
-        Dim Request As HttpWebResponse
+        Dim Request As HttpWebRequest
+        Dim Response As HttpWebResponse
         Dim Encoder As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
-        Dim FirstIndex As Integer
+        Dim CharsRead As Integer
         Dim CharBuffer(256) As Char
         Dim MyReader As System.IO.StreamReader
         Dim MyStream As System.IO.Stream
-        Dim RangeFound As Boolean
+        Dim TileUpToDate As Boolean
         Dim LastWriteTime As DateTime
         Dim LastRenderedTimeSubstring As String
         Dim LastRenderedTimeString As String
         Dim LastRendered As DateTime
-        RangeFound = False
+        TileUpToDate = False
         If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "/" & Zoom) = False Then
             My.Computer.FileSystem.CreateDirectory(LocalDirectory & "/" & Zoom)
         End If
@@ -87,21 +87,21 @@ Class DownloaderContainer
                 ' The render status is asked only below zoom 16 and only when a local copy exists.
                 ' In every other case the tile is downloaded without a check.
                 If (Zoom < 16) And (My.Computer.FileSystem.FileExists(LocalDirectory & "/" & Zoom & "/" & x & "/" & y & ".png") = True) Then
-                    Response = HttpWebRequest.Create(TileServer & Zoom & "/" & x & "/" & y & ".png/status")
+                    Request = HttpWebRequest.Create(TileServer & Zoom & "/" & x & "/" & y & ".png/status")
                     ' Any failure in the status check is swallowed and the tile is then
                     ' downloaded. This covers a network error, a short page, or a page without the
                     ' marker.
                     Try
-                        Request = Response.GetResponse()
-                        If Request.StatusCode = HttpStatusCode.OK Then
-                            MyStream = Request.GetResponseStream()
+                        Response = Request.GetResponse()
+                        If Response.StatusCode = HttpStatusCode.OK Then
+                            MyStream = Response.GetResponseStream()
                             MyReader = New System.IO.StreamReader(MyStream, Encoder)
                             ' One Read call is made, and only what it returns is searched. That is
                             ' at most 255 characters.
-                            FirstIndex = MyReader.Read(CharBuffer, 0, 255)
+                            CharsRead = MyReader.Read(CharBuffer, 0, 255)
                             MyReader.Close()
-                            Request.Close()
-                            LastRenderedTimeSubstring = New String(CharBuffer, 0, FirstIndex)
+                            Response.Close()
+                            LastRenderedTimeSubstring = New String(CharBuffer, 0, CharsRead)
                             ' Skips the 16-character marker and 5 more characters.
                             LastRenderedTimeSubstring = LastRenderedTimeSubstring.Remove(0, LastRenderedTimeSubstring.LastIndexOf("Last rendered at") + 21)
                             ' Keeps 20 characters and moves characters 7 to 14 to the end after a
@@ -111,25 +111,23 @@ Class DownloaderContainer
                             LastRenderedTimeString = LastRenderedTimeSubstring.Substring(7, 8)
                             LastRenderedTimeSubstring = LastRenderedTimeSubstring.Remove(7, 8)
                             LastRenderedTimeSubstring = LastRenderedTimeSubstring & " " & LastRenderedTimeString
-                            Dim result As DateTime
                             ' Parsing uses the current culture. If parsing fails, the tile is
                             ' downloaded.
-                            If DateTime.TryParse(LastRenderedTimeSubstring, result) Then
-                                LastRendered = result
+                            If DateTime.TryParse(LastRenderedTimeSubstring, LastRendered) Then
                                 LastWriteTime = New System.IO.FileInfo(LocalDirectory & "/" & Zoom & "/" & x & "/" & y & ".png").LastWriteTimeUtc
                                 ' DateTime comparison uses ticks only, so the parsed time is
                                 ' treated as UTC. A render time equal to the file time still
                                 ' downloads.
                                 If LastRendered < LastWriteTime Then
                                     TilesSkipped += 1
-                                    RangeFound = True
+                                    TileUpToDate = True
                                 End If
                             End If
                         End If
                     Catch ex As Exception
                     End Try
                 End If
-                If RangeFound = False Then
+                If TileUpToDate = False Then
                     Try
                         ' Arguments are no credentials, no dialog, a 2000 ms connection timeout,
                         ' and overwrite of the existing file.
@@ -158,7 +156,7 @@ Class DownloaderContainer
                 ' Exactly one progress step is taken per tile, whatever the outcome. The progress
                 ' bar maximum must therefore equal the tile count.
                 ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
-                RangeFound = False
+                TileUpToDate = False
             Next
         Next
     End Sub
@@ -166,66 +164,62 @@ Class DownloaderContainer
     ''' Rechecks every file already stored under zoom folders 1 to 18.
     ''' </summary>
     Public Sub Update()
-        Dim Response As HttpWebRequest
-        Dim Request As HttpWebResponse
+        Dim Request As HttpWebRequest
+        Dim Response As HttpWebResponse
         Dim Encoder As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
         Dim TileZoom As String
-        Dim FirstIndex As Integer
+        Dim CharsRead As Integer
         Dim CharBuffer(256) As Char
         Dim MyReader As System.IO.StreamReader
         Dim MyStream As System.IO.Stream
-        Dim RangeFound As Boolean
+        Dim TileUpToDate As Boolean
         Dim LastWriteTime As DateTime
         Dim LastRenderedTimeSubstring As String
         Dim LastRenderedTimeString As String
-        Dim LastRenderedTimeHoldingVariable As String
         Dim LastRendered As DateTime
-        Dim Success As String
-        Dim Failure As String
-        RangeFound = False
+        Dim UpdatedPlural As String
+        Dim SkippedPlural As String
+        TileUpToDate = False
         TilesUpdated = 0
         TilesSkipped = 0
         EveryCounter = Every
         For i = 1 To 18
             TileZoom = i.ToString
             If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "/" & TileZoom) Then
-                Dim Zoomer As New System.IO.DirectoryInfo(LocalDirectory & "/" & TileZoom)
-                For Each d In Zoomer.GetDirectories
-                    Dim Stretcher As New System.IO.DirectoryInfo(d.FullName)
-                    For Each f In Stretcher.GetFiles
+                Dim ZoomFolder As New System.IO.DirectoryInfo(LocalDirectory & "/" & TileZoom)
+                For Each d In ZoomFolder.GetDirectories
+                    For Each f In d.GetFiles
                         ' Thumbs.db is skipped but still takes a progress step. Every other file
                         ' is checked whatever its extension.
                         If f.Name <> "Thumbs.db" Then
-                            Response = HttpWebRequest.Create(TileServer & TileZoom & "/" & d.Name & "/" & f.Name & "/status")
+                            Request = HttpWebRequest.Create(TileServer & TileZoom & "/" & d.Name & "/" & f.Name & "/status")
                             ' The download sits in the same Try as the status check. A failed
                             ' status request therefore skips the download.
                             Try
-                                Request = Response.GetResponse()
-                                If Request.StatusCode = HttpStatusCode.OK Then
-                                    MyStream = Request.GetResponseStream()
+                                Response = Request.GetResponse()
+                                If Response.StatusCode = HttpStatusCode.OK Then
+                                    MyStream = Response.GetResponseStream()
                                     MyReader = New System.IO.StreamReader(MyStream, Encoder)
-                                    FirstIndex = MyReader.Read(CharBuffer, 0, 255)
+                                    CharsRead = MyReader.Read(CharBuffer, 0, 255)
                                     MyReader.Close()
-                                    Request.Close()
-                                    LastRenderedTimeHoldingVariable = New String(CharBuffer, 0, FirstIndex)
-                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable.Remove(0, LastRenderedTimeHoldingVariable.LastIndexOf("Last rendered at") + 21)
+                                    Response.Close()
+                                    LastRenderedTimeSubstring = New String(CharBuffer, 0, CharsRead)
+                                    LastRenderedTimeSubstring = LastRenderedTimeSubstring.Remove(0, LastRenderedTimeSubstring.LastIndexOf("Last rendered at") + 21)
                                     ' Parsed as in DownloadGeneric: cut to 20 characters, the time
                                     ' moved to the end after a space.
-                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable.Substring(0, 20)
-                                    LastRenderedTimeString = LastRenderedTimeHoldingVariable.Substring(7, 8)
-                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable.Remove(7, 8)
-                                    LastRenderedTimeHoldingVariable = LastRenderedTimeHoldingVariable & " " & LastRenderedTimeString
-                                    Dim result As DateTime
-                                    If DateTime.TryParse(LastRenderedTimeHoldingVariable, result) Then
-                                        LastRendered = result
+                                    LastRenderedTimeSubstring = LastRenderedTimeSubstring.Substring(0, 20)
+                                    LastRenderedTimeString = LastRenderedTimeSubstring.Substring(7, 8)
+                                    LastRenderedTimeSubstring = LastRenderedTimeSubstring.Remove(7, 8)
+                                    LastRenderedTimeSubstring = LastRenderedTimeSubstring & " " & LastRenderedTimeString
+                                    If DateTime.TryParse(LastRenderedTimeSubstring, LastRendered) Then
                                         LastWriteTime = f.LastWriteTimeUtc
                                         If LastRendered < LastWriteTime Then
                                             TilesSkipped += 1
-                                            RangeFound = True
+                                            TileUpToDate = True
                                         End If
                                     End If
                                 End If
-                                If RangeFound = False Then
+                                If TileUpToDate = False Then
                                     My.Computer.Network.DownloadFile(TileServer & TileZoom & "/" & d.Name & "/" & f.Name, LocalDirectory & "/" & TileZoom & "/" & d.Name & "/" & f.Name, "", "", False, 2000, True)
                                     ParentForm.Invoke(ParentForm.PictureBox1LoadDelegate, {LocalDirectory & "/" & TileZoom & "/" & d.Name & "/" & f.Name})
                                     TilesUpdated += 1
@@ -249,22 +243,22 @@ Class DownloaderContainer
                             End Try
                         End If
                         ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
-                        RangeFound = False
+                        TileUpToDate = False
                     Next
                 Next
             End If
         Next
         If TilesUpdated = 1 Then
-            Success = ""
+            UpdatedPlural = ""
         Else
-            Success = "s"
+            UpdatedPlural = "s"
         End If
         If TilesSkipped = 1 Then
-            Failure = ""
+            SkippedPlural = ""
         Else
-            Failure = "s"
+            SkippedPlural = "s"
         End If
-        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Update complete. " & TilesUpdated & " tile" & Success & " updated, " & TilesSkipped & " tile" & Failure & " skipped." & vbCrLf})
+        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Update complete. " & TilesUpdated & " tile" & UpdatedPlural & " updated, " & TilesSkipped & " tile" & SkippedPlural & " skipped." & vbCrLf})
         ParentForm.Invoke(ParentForm.CallDownloadingCompleteDelegate)
     End Sub
     ''' <summary>
@@ -272,39 +266,39 @@ Class DownloaderContainer
     ''' levels.
     ''' </summary>
     Public Sub DownloadSlippy()
-        Dim TenThePowerOfZoom As Integer
-        Dim SubtendedCurrentZoom As Integer
+        Dim TwoToThePowerOfZoom As Integer
+        Dim CurrentZoom As Integer
         TilesUpdated = 0
         TilesSkipped = 0
         EveryCounter = Every
-        For Each SubtendedCurrentZoom In ZoomLevels
-            Zoom = SubtendedCurrentZoom
-            TenThePowerOfZoom = 2 ^ Zoom
+        For Each CurrentZoom In ZoomLevels
+            Zoom = CurrentZoom
+            TwoToThePowerOfZoom = 2 ^ Zoom
             ' Both axes map linearly, so the bounds must be in the units of MaxExtent, with
             ' -MaxExtent..+MaxExtent spanning the grid. Example at zoom 2 with MinLon =
             ' -MaxExtent/2 and MaxLon = 0: MinX = floor(0.25*4) = 1 and MaxX = floor(0.5*4) = 2.
             ' Nothing clamps the result, so MaxLon = +MaxExtent gives MaxX = 2^z.
-            MaxX = Math.Floor((MaxLon + MaxExtent) / (2 * MaxExtent) * TenThePowerOfZoom)
-            MinX = Math.Floor((MinLon + MaxExtent) / (2 * MaxExtent) * TenThePowerOfZoom)
+            MaxX = Math.Floor((MaxLon + MaxExtent) / (2 * MaxExtent) * TwoToThePowerOfZoom)
+            MinX = Math.Floor((MinLon + MaxExtent) / (2 * MaxExtent) * TwoToThePowerOfZoom)
             ' Rows count down from the top edge. MaxLat therefore gives MinY, and MinLat gives
             ' MaxY.
-            MinY = Math.Floor((1 - ((MaxLat + MaxExtent) / (2 * MaxExtent))) * TenThePowerOfZoom)
-            MaxY = Math.Floor((1 - ((MinLat + MaxExtent) / (2 * MaxExtent))) * TenThePowerOfZoom)
+            MinY = Math.Floor((1 - ((MaxLat + MaxExtent) / (2 * MaxExtent))) * TwoToThePowerOfZoom)
+            MaxY = Math.Floor((1 - ((MinLat + MaxExtent) / (2 * MaxExtent))) * TwoToThePowerOfZoom)
             DownloadGeneric()
         Next
-        Dim Success As String
-        Dim Failure As String
+        Dim UpdatedPlural As String
+        Dim SkippedPlural As String
         If TilesUpdated = 1 Then
-            Success = ""
+            UpdatedPlural = ""
         Else
-            Success = "s"
+            UpdatedPlural = "s"
         End If
         If TilesSkipped = 1 Then
-            Failure = ""
+            SkippedPlural = ""
         Else
-            Failure = "s"
+            SkippedPlural = "s"
         End If
-        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Download complete. " & TilesUpdated & " tile" & Success & " updated, " & TilesSkipped & " tile" & Failure & " skipped." & vbCrLf})
+        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Download complete. " & TilesUpdated & " tile" & UpdatedPlural & " updated, " & TilesSkipped & " tile" & SkippedPlural & " skipped." & vbCrLf})
         ParentForm.Invoke(ParentForm.CallDownloadingCompleteDelegate)
     End Sub
     ''' <summary>
@@ -314,19 +308,19 @@ Class DownloaderContainer
     Public Sub DownloadErrors()
         Dim InstanceTileServer As TileServerClass = Nothing
         Dim TileAttributesRaw As String
-        Dim YCoo, ZCoo As Integer
+        Dim TileX, TileY As Integer
         TilesUpdated = 0
         ' "First" fetches the first entry. Passing "Failed" or "Success" with a URL records that
         ' outcome and returns the next entry.
         TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"First", ""})
         While TileAttributesRaw <> ""
-            ' Assumes a 4-character extension. For example, h/t/3/5/7.png gives ZCoo 7 (the file
-            ' name), YCoo 5 (the folder), Zoom 3 and TileServer h/t/. A non-numeric segment makes
+            ' Assumes a 4-character extension. For example, h/t/3/5/7.png gives TileY 7 (the file
+            ' name), TileX 5 (the folder), Zoom 3 and TileServer h/t/. A non-numeric segment makes
             ' CInt throw outside any Try, which ends the method.
             TileAttributesRaw = TileAttributesRaw.Remove(TileAttributesRaw.Count - 4, 4)
-            ZCoo = CInt(TileAttributesRaw.Substring(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1))
+            TileY = CInt(TileAttributesRaw.Substring(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1))
             TileAttributesRaw = TileAttributesRaw.Remove(TileAttributesRaw.LastIndexOf("/"), TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/"))
-            YCoo = CInt(TileAttributesRaw.Substring(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1))
+            TileX = CInt(TileAttributesRaw.Substring(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1))
             TileAttributesRaw = TileAttributesRaw.Remove(TileAttributesRaw.LastIndexOf("/"), TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/"))
             Zoom = CInt(TileAttributesRaw.Substring(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1))
             TileAttributesRaw = TileAttributesRaw.Remove(TileAttributesRaw.LastIndexOf("/") + 1, TileAttributesRaw.Count - TileAttributesRaw.LastIndexOf("/") - 1)
@@ -352,20 +346,20 @@ Class DownloaderContainer
                 If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "\" & Zoom) = False Then
                     My.Computer.FileSystem.CreateDirectory(LocalDirectory & "\" & Zoom)
                 End If
-                If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "\" & Zoom & "\" & YCoo) = False Then
-                    My.Computer.FileSystem.CreateDirectory(LocalDirectory & "\" & Zoom & "\" & YCoo)
+                If My.Computer.FileSystem.DirectoryExists(LocalDirectory & "\" & Zoom & "\" & TileX) = False Then
+                    My.Computer.FileSystem.CreateDirectory(LocalDirectory & "\" & Zoom & "\" & TileX)
                 End If
             Catch ex As Exception
                 ' Continue While skips the shared lines at the end of the loop, so each catch
                 ' takes its own progress step and fetches the next entry.
-                FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {TileServer & Zoom & "\" & YCoo & "\" & ZCoo & ":  " & ex.Message & vbCrLf})
+                FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {TileServer & Zoom & "\" & TileX & "\" & TileY & ":  " & ex.Message & vbCrLf})
                 ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
-                TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Failed", TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png"})
+                TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Failed", TileServer & Zoom & "/" & TileX & "/" & TileY & ".png"})
                 Continue While
             End Try
             Try
-                My.Computer.Network.DownloadFile(TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png", LocalDirectory & "\" & Zoom & "\" & YCoo & "\" & ZCoo & ".png", "", "", False, 2000, True)
-                ParentForm.Invoke(ParentForm.PictureBox1LoadDelegate, {LocalDirectory & "/" & Zoom & "/" & YCoo & "/" & ZCoo & ".png"})
+                My.Computer.Network.DownloadFile(TileServer & Zoom & "/" & TileX & "/" & TileY & ".png", LocalDirectory & "\" & Zoom & "\" & TileX & "\" & TileY & ".png", "", "", False, 2000, True)
+                ParentForm.Invoke(ParentForm.PictureBox1LoadDelegate, {LocalDirectory & "/" & Zoom & "/" & TileX & "/" & TileY & ".png"})
                 TilesUpdated += 1
                 If EveryCounter = 0 Then
                     For i = Pause To 1 Step -1
@@ -380,22 +374,22 @@ Class DownloaderContainer
                     EveryCounter = EveryCounter - 1
                 End If
             Catch ex As Exception
-                FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png:  " & ex.Message & vbCrLf})
+                FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {TileServer & Zoom & "/" & TileX & "/" & TileY & ".png:  " & ex.Message & vbCrLf})
                 ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
-                TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Failed", TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png"})
+                TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Failed", TileServer & Zoom & "/" & TileX & "/" & TileY & ".png"})
                 Continue While
             End Try
             ' Each entry gets exactly one progress step and one exchange, on every path.
             ParentForm.Invoke(ParentForm.ProgressBarPerformStepDelegate)
-            TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Success", TileServer & Zoom & "/" & YCoo & "/" & ZCoo & ".png"})
+            TileAttributesRaw = FrontForm.Invoke(FrontForm.ErrorTileFilenamesExchanger, {"Success", TileServer & Zoom & "/" & TileX & "/" & TileY & ".png"})
         End While
-        Dim Success As String
+        Dim UpdatedPlural As String
         If TilesUpdated = 1 Then
-            Success = ""
+            UpdatedPlural = ""
         Else
-            Success = "s"
+            UpdatedPlural = "s"
         End If
-        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Download complete. " & TilesUpdated & " tile" & Success & " updated." & vbCrLf})
+        FrontForm.Invoke(FrontForm.TextBoxUpdaterDelegate, {"Download complete. " & TilesUpdated & " tile" & UpdatedPlural & " updated." & vbCrLf})
         ParentForm.Invoke(ParentForm.CallDownloadingCompleteDelegate)
     End Sub
 End Class
