@@ -269,17 +269,17 @@ Public Class Form1
 #Region "Choose Directory"
 
     Private Sub BrowseB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseB.Click
-        Dim FilePathTester As New FolderBrowserDialog
+        Dim FolderBrowser As New FolderBrowserDialog
         If DirectoryTB.Text = "" Then
             ' With no folder entered yet, browsing starts at My Computer. Otherwise it opens at
             ' the current folder.
-            FilePathTester.RootFolder = Environment.SpecialFolder.MyComputer
+            FolderBrowser.RootFolder = Environment.SpecialFolder.MyComputer
         Else
-            FilePathTester.SelectedPath = DirectoryTB.Text
+            FolderBrowser.SelectedPath = DirectoryTB.Text
         End If
-        FilePathTester.ShowNewFolderButton = True
-        If FilePathTester.ShowDialog = Windows.Forms.DialogResult.OK Then
-            DirectoryTB.Text = FilePathTester.SelectedPath
+        FolderBrowser.ShowNewFolderButton = True
+        If FolderBrowser.ShowDialog = Windows.Forms.DialogResult.OK Then
+            DirectoryTB.Text = FolderBrowser.SelectedPath
         End If
     End Sub
 
@@ -418,7 +418,7 @@ Public Class Form1
         MinXTB.SelectAll()
     End Sub
 
-    Private Sub MinyTB_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MinYTB.GotFocus
+    Private Sub MinYTB_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MinYTB.GotFocus
         MinYTB.SelectAll()
     End Sub
 
@@ -800,22 +800,22 @@ Public Class Form1
     ''' </summary>
     Private Function SaveB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveB.Click
         Dim WorkingCorrectly As Boolean = True
-        Dim TileMaker2 As FileStream = Nothing
+        Dim TileWriter As FileStream = Nothing
         Try
             ' FileMode.Create truncates an existing file before serialising. An exception part-way
             ' through leaves a truncated file on disk.
-            TileMaker2 = New FileStream(SettingsDir & "/TileServers.xml", FileMode.Create)
+            TileWriter = New FileStream(SettingsDir & "/TileServers.xml", FileMode.Create)
             'Serialize the list of details of tile servers to file and save:
             Dim ThisXMLSerializer As New XmlSerializer(TileServerList.GetType)
-            ThisXMLSerializer.Serialize(TileMaker2, TileServerList)
+            ThisXMLSerializer.Serialize(TileWriter, TileServerList)
             ServerListSaved = True
             TabControl1.TabPages("SettingsTab").Text = "Settings"
         Catch ex As Exception
             MsgBox("The following error was encountered whilst trying to save the details to disk." & vbCrLf & "The settings have NOT been saved." & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Error")
             WorkingCorrectly = False
         Finally
-            If TileMaker2 IsNot Nothing Then
-                TileMaker2.Close()
+            If TileWriter IsNot Nothing Then
+                TileWriter.Close()
             End If
         End Try
         Return WorkingCorrectly
@@ -849,7 +849,7 @@ Public Class Form1
 #Region "Windows 7 taskbar"
     Private Sub UpdateTotalTileCount(ByVal TheInteger As Integer)
         TotalTileCount = TotalTileCount + TheInteger
-        WindowsTaskbar.SetProgressValue(CType(TotalTileDownloaded, Integer), CType(TotalTileCount, Integer))
+        WindowsTaskbar.SetProgressValue(TotalTileDownloaded, TotalTileCount)
     End Sub
 
     Private Sub UpdateTotalTileDownloaded(ByVal TheInteger As Integer)
@@ -860,9 +860,9 @@ Public Class Form1
         If TotalTileDownloaded >= TotalTileCount Then 'just to make sure we don't do anything weird if they somehow become out of sync; also impliies the job is done
             TotalTileCount = 0
             TotalTileDownloaded = 0
-            WindowsTaskbar.SetProgressValue(CType(0, Integer), CType(1, Integer))
+            WindowsTaskbar.SetProgressValue(0, 1)
         Else
-            WindowsTaskbar.SetProgressValue(CType(TotalTileDownloaded, Integer), CType(TotalTileCount, Integer))
+            WindowsTaskbar.SetProgressValue(TotalTileDownloaded, TotalTileCount)
         End If
     End Sub
 #End Region
@@ -983,7 +983,7 @@ Public Class Form1
                     ' The file holds one tab-separated "path<TAB>error" line per entry, ticked or
                     ' not. Tick states are not stored. An empty list writes nothing and leaves any
                     ' earlier file untouched.
-                    StreamWriter1.WriteLine(TileInformation.Text & Chr(9) & TileInformation.SubItems(1).Text)
+                    StreamWriter1.WriteLine(TileInformation.Text & vbTab & TileInformation.SubItems(1).Text)
                 Next
                 FeedbackTB.AppendText("Error list saved" & vbCrLf)
             Catch ex As Exception
@@ -1011,7 +1011,7 @@ Public Class Form1
                 Dim LineFromFile As String = StreamReader1.ReadLine
                 'Loop through the text file until an empty line is found:
                 While LineFromFile <> ""
-                    ReadFromTextFile = LineFromFile.Split(Chr(9))
+                    ReadFromTextFile = LineFromFile.Split(vbTab)
                     Dim NewErrorsListViewItem As New ListViewItem(ReadFromTextFile(0))
                     NewErrorsListViewItem.SubItems.Add(ReadFromTextFile(1))
                     NewErrorsListViewItem.Checked = True
