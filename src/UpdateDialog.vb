@@ -14,7 +14,7 @@ Public Class UpdateDialog
     Private SecondThread As Thread
     Private FS As IO.FileStream
 
-    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpdateNow_Button.Click
+    Private Sub UpdateNow_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpdateNow_Button.Click
         DownloadingLabel.Visible = True
         DownloadingLabel.Refresh()
         UpdateNow_Button.Enabled = False
@@ -72,7 +72,7 @@ Public Class UpdateDialog
                 ProcessInfo.WindowStyle = ProcessWindowStyle.Normal
                 ProcessInfo.UseShellExecute = True
 
-                    Dim UpdaterProcess As Process = Process.Start(ProcessInfo)
+                    Process.Start(ProcessInfo)
 
             Catch ex As Exception
                     MsgBox("Unable to launch TileDownLoaderUpdater.exe!" & vbNewLine & "The file should be in " & My.Computer.FileSystem.SpecialDirectories.Temp & vbNewLine & "You can either try moving that file to the install folder and manually running it, or restarting TileDownloader and trying again." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, "Update Failed")

@@ -11,7 +11,7 @@ Class UpdateDownloadContainer
 
     Public Sub DownloadUpdate(ByVal FileLocation As String)
 
-        Dim temp As Stream = Nothing
+        Dim ResponseStream As Stream = Nothing
 
         Try
             Dim Req As System.Net.HttpWebRequest = CType(System.Net.WebRequest.Create(UpdaterFileLocation), System.Net.HttpWebRequest)
@@ -21,27 +21,27 @@ Class UpdateDownloadContainer
 
             ParentForm.Invoke(ParentForm.ProgressBarMaximumUpdater, CInt(Resp.ContentLength))
 
-            temp = Resp.GetResponseStream()
+            ResponseStream = Resp.GetResponseStream()
 
-            Dim by(1024) As Byte
-            Dim osize As Integer = temp.Read(by, 0, CInt(by.Length))
-            ParentForm.Invoke(ParentForm.ProgressBarIncrementer, osize)
+            Dim Buffer(1024) As Byte
+            Dim BytesRead As Integer = ResponseStream.Read(Buffer, 0, Buffer.Length)
+            ParentForm.Invoke(ParentForm.ProgressBarIncrementer, BytesRead)
 
-            While (osize > 0)
-                FS.Write(by, 0, osize)
-                osize = temp.Read(by, 0, CInt(by.Length))
-                ParentForm.Invoke(ParentForm.ProgressBarIncrementer, osize)
+            While (BytesRead > 0)
+                FS.Write(Buffer, 0, BytesRead)
+                BytesRead = ResponseStream.Read(Buffer, 0, Buffer.Length)
+                ParentForm.Invoke(ParentForm.ProgressBarIncrementer, BytesRead)
             End While
 
-            temp.Close()
+            ResponseStream.Close()
 
             ParentForm.Invoke(ParentForm.DownloadThreadFinishedInvoker, "")
         Catch ex As Threading.ThreadAbortException
             'do nothing
 
         Catch ex As SystemException
-            If temp IsNot Nothing Then
-                temp.Close()
+            If ResponseStream IsNot Nothing Then
+                ResponseStream.Close()
             End If
             ParentForm.Invoke(ParentForm.DownloadThreadFinishedInvoker, ex.Message)
         End Try

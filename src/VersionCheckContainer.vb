@@ -1,4 +1,3 @@
-Imports System.Timers
 Imports System.Xml
 
 Friend Class VersionCheckContainer
@@ -42,7 +41,7 @@ Friend Class VersionCheckContainer
         End Try
 
         UpdateDialog.ReleaseNotesTB.Text = Result
-        Dim Dr As DialogResult = UpdateDialog.ShowDialog
+        UpdateDialog.ShowDialog()
 
         ParentForm.Invoke(ParentForm.CheckNowButtonActivator)
     End Sub
